@@ -58,13 +58,11 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControlContent1(ByVal __ctrl As System.Web.UI.Control)
-            Dim gridControl As usercontrols_tradefinancegrid_ascx
             Dim parser As IParserAccessor = __ctrl
             ' Markup before the grid comes from the string resource at offset 0, 388 characters
             ' long.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 388, True))
-            gridControl = Me.__BuildControluxPendigExportLC()
-            parser.AddParsedSubObject(gridControl)
+            parser.AddParsedSubObject(Me.__BuildControluxPendigExportLC())
             ' Closes the fieldset and table opened in that markup; _page points grid rows to the
             ' export application page.
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        </fieldset>" & vbCrLf & "        </td>" & vbCrLf & "        </tr>" & vbCrLf & "        " & vbCrLf & "           " & vbCrLf & "        " & vbCrLf & "        </table>" & vbCrLf & "       " & vbCrLf & "    <script>" & vbCrLf & "        var _page = ""LCApplication.aspx?IsImport=0"";" & vbCrLf & "    </script>" & vbCrLf))
